@@ -160,7 +160,7 @@ Partial Class IP_PackageSelection
                         Dim Enddate As Date
                         _genFun.ConvertToDate(txtStdate.Value, Stdate, "dd/MM/yyyy")
                         _genFun.ConvertToDate(txtEndDate.Value, Enddate, "dd/MM/yyyy")
-                        txtDuration.Value = DateDiff(DateInterval.Day, Stdate, Enddate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
+                        txtDuration.Value = DateDiff(DateInterval.Day, Stdate, Enddate, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) + 1
                     End If
 
                     BindPackage()
@@ -287,6 +287,26 @@ Partial Class IP_PackageSelection
         End Try
     End Function
 #End Region
+#Region "GET PACKAGE BY CODE OR NAME FOR THE ROOM TYPE"
+    <WebMethod()> _
+    Public Shared Function GetPackage(ByVal paramData As Dictionary(Of String, String)) As Dictionary(Of String, String)
+        Dim objIPBLL As New Cylaza.Mediware.CAS.Domain.IPAdmissionBLL
+        Dim dict As New Dictionary(Of String, String)
+        Dim dtPackage As DataTable = objIPBLL.GetDatatableForPackage("", paramData("Package").Trim, "", paramData("RtCode"), "")
+        If dtPackage.Rows.Count = 0 Then
+            dtPackage = objIPBLL.GetDatatableForPackage(paramData("Package").Trim, "", "", paramData("RtCode"), "")
+        End If
+        If dtPackage.Rows.Count = 0 Then
+            dict.Add("Pkcode", "N")
+        Else
+            dict.Add("Pkcode", dtPackage.Rows(0)("Pk_Code"))
+            dict.Add("PackName", dtPackage.Rows(0)("Pkc_Desc"))
+            dict.Add("Amount", dtPackage.Rows(0)("Amount"))
+            dict.Add("PackAmount", dtPackage.Rows(0)("PackAmount"))
+        End If
+        Return dict
+    End Function
+#End Region
     Private Sub RunScript(ByVal Script As String, Optional ByVal addScriptTag As Boolean = False)
         If addScriptTag Then
             Script = "$(document).ready(function() {   " & Script & "});"
@@ -362,7 +382,7 @@ Partial Class IP_PackageSelection
                         pkgRow("Slno") = slno + 1
                         pkgRow("Pk_Code") = hidPkcode.Value
                         pkgRow("Pkc_Desc") = txtPackName.Value
-                        pkgRow("Amount") = FormatNumber(Val(txtAmount.Value), hidDecimal.Value)
+                        pkgRow("Amount") = FormatNumber(Val(txtAmount.Value), hidDecimal.Value, GroupDigits:=TriState.False)
 
                         pkgRow("Stdate") = txtStdate.Value
                         pkgRow("Duration") = txtDuration.Value
@@ -378,7 +398,7 @@ Partial Class IP_PackageSelection
                         pkgRow("Slno") = slno + 1
                         pkgRow("Pk_Code") = CType(row.FindControl("hidPkcode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                         pkgRow("Pkc_Desc") = CType(row.FindControl("hidPkcDesc"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                        pkgRow("Amount") = FormatNumber(Val(CType(row.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value)
+                        pkgRow("Amount") = FormatNumber(Val(CType(row.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value, GroupDigits:=TriState.False)
 
                         pkgRow("Stdate") = CType(row.FindControl("hidStdate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                         pkgRow("Duration") = CType(row.FindControl("hidDuration"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
@@ -394,7 +414,7 @@ Partial Class IP_PackageSelection
                     pkgRow("Slno") = slno + 1
                     pkgRow("Pk_Code") = CType(row.FindControl("hidPkcode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                     pkgRow("Pkc_Desc") = CType(row.FindControl("hidPkcDesc"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                    pkgRow("Amount") = FormatNumber(Val(CType(row.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value)
+                    pkgRow("Amount") = FormatNumber(Val(CType(row.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value, GroupDigits:=TriState.False)
 
                     pkgRow("Stdate") = CType(row.FindControl("hidStdate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                     pkgRow("Duration") = CType(row.FindControl("hidDuration"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
@@ -416,19 +436,19 @@ Partial Class IP_PackageSelection
 
                 If hidPackageMode.Value = "N" Then
                     If (rptPackage.Items.Count = 1 And Val(hidSecPackDiscount.Value) > 0) Then
-                        pkgRow("Amount") = FormatNumber(Val(txtPackAmount.Value) - (Val(txtPackAmount.Value) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value)
+                        pkgRow("Amount") = FormatNumber(Val(txtPackAmount.Value) - (Val(txtPackAmount.Value) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
 
                     ElseIf (rptPackage.Items.Count = 2 And Val(hidThdPackDiscount.Value) > 0) Then
-                        pkgRow("Amount") = FormatNumber(Val(txtPackAmount.Value) - (Val(txtPackAmount.Value) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value)
+                        pkgRow("Amount") = FormatNumber(Val(txtPackAmount.Value) - (Val(txtPackAmount.Value) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
 
                     Else
-                        pkgRow("Amount") = FormatNumber(Val(txtAmount.Value), hidDecimal.Value)
+                        pkgRow("Amount") = FormatNumber(Val(txtAmount.Value), hidDecimal.Value, GroupDigits:=TriState.False)
 
 
                     End If
 
                 Else
-                    pkgRow("Amount") = FormatNumber(Val(txtAmount.Value), hidDecimal.Value)
+                    pkgRow("Amount") = FormatNumber(Val(txtAmount.Value), hidDecimal.Value, GroupDigits:=TriState.False)
 
                 End If
                 pkgRow("Stdate") = txtStdate.Value
@@ -485,11 +505,11 @@ Partial Class IP_PackageSelection
                             If (e.CommandArgument = CType(.Items(i).FindControl("hidPkcode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value) Then
                                 hidPkcode.Value = CType(.Items(i).FindControl("hidPkcode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                                 txtPackName.Value = CType(.Items(i).FindControl("hidPkcdesc"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                                txtAmount.Value = FormatNumber(Val(CType(.Items(i).FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value)
+                                txtAmount.Value = FormatNumber(Val(CType(.Items(i).FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value, GroupDigits:=TriState.False)
                                 txtStdate.Value = CType(.Items(i).FindControl("hidStdate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                                 txtDuration.Value = CType(.Items(i).FindControl("hidDuration"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                                 txtEndDate.Value = CType(.Items(i).FindControl("hidEndDate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                                txtPackAmount.Value = FormatNumber(Val(CType(.Items(i).FindControl("hidActualAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value)
+                                txtPackAmount.Value = FormatNumber(Val(CType(.Items(i).FindControl("hidActualAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value, GroupDigits:=TriState.False)
                                 txtDiscountPer.Value = FormatNumber(Val(CType(.Items(i).FindControl("hidDiscountPer"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), 2)
                                 hidEdit.Value = "Y"
                             End If
@@ -520,13 +540,13 @@ Partial Class IP_PackageSelection
 
                                 pkgRow("Pk_Code") = CType(.FindControl("hidPkcode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                                 pkgRow("Pkc_Desc") = CType(.FindControl("hidPkcDesc"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                                pkgRow("Amount") = FormatNumber(Val(CType(.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value)
+                                pkgRow("Amount") = FormatNumber(Val(CType(.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value, GroupDigits:=TriState.False)
 
                                 pkgRow("Stdate") = CType(.FindControl("hidStdate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
                                 pkgRow("Duration") = CType(.FindControl("hidDuration"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
 
                                 pkgRow("EndDate") = CType(.FindControl("hidEnddate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                                pkgRow("Actualamount") = FormatNumber(Val(CType(.FindControl("hidActualAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value)
+                                pkgRow("Actualamount") = FormatNumber(Val(CType(.FindControl("hidActualAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), hidDecimal.Value, GroupDigits:=TriState.False)
                                 pkgRow("DiscountPer") = FormatNumber(Val(CType(.FindControl("hidDiscountPer"), System.Web.UI.HtmlControls.HtmlInputHidden).Value), 2)
 
                                 dtPackage.Rows.Add(pkgRow)
@@ -644,18 +664,18 @@ Partial Class IP_PackageSelection
                 If hidPackageMode.Value = "N" Then
                     If Count >= 2 And i = 1 And Val(hidSecPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value)
+                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = hidSecPackDiscount.Value
                     ElseIf Count >= 3 And i = 2 And Val(hidThdPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value)
+                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = hidThdPackDiscount.Value
                     Else
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value)
+                        rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = 0
                     End If
                 Else
-                    rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value)
+                    rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)
                     rowCount("DiscountPer") = 0
                 End If
 
