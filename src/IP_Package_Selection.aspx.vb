@@ -664,11 +664,11 @@ Partial Class IP_PackageSelection
                 If hidPackageMode.Value = "N" Then
                     If Count >= 2 And i = 1 And Val(hidSecPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
+                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(rowCount("DiscountPer")) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = hidSecPackDiscount.Value
                     ElseIf Count >= 3 And i = 2 And Val(hidThdPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(txtDiscountPer.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
+                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(rowCount("DiscountPer")) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = hidThdPackDiscount.Value
                     Else
                         rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)

@@ -63,7 +63,7 @@ Public Class PackageListTests
         Enter(site, "TP3", "1400", "1500", "15")
         site.PostBack("btAddPack")
         Assert.Equal({"TP1", "TP2", "TP3"}, site.Rows("hidPkcode"))
-        Assert.Equal({"24000.00", "1275.00"}, {site.Rows("hidAmount")(0), site.Rows("hidAmount")(2)})
+        Assert.Equal({"24000.00", "3600.00", "1275.00"}, site.Rows("hidAmount"))
         Assert.Equal({"0", "10.00", "15.00"}, site.Rows("hidDiscountPer"))
         Assert.Matches("<tr class=""pkrow"">\s*<td>1</td>[\s\S]*<td>2</td>[\s\S]*<td>3</td>", site.Html)
     End Sub
