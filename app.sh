@@ -28,7 +28,7 @@ start_db() {
         su postgres -c "psql -qc \"create role $DB_USER login password '$DB_PASSWORD'\""
     su postgres -c "psql -qAtc \"select 1 from pg_database where datname='$DB_NAME'\"" | grep -q 1 ||
         su postgres -c "createdb -O $DB_USER $DB_NAME"
-    PGPASSWORD=$DB_PASSWORD psql -q -h 127.0.0.1 -U $DB_USER -d $DB_NAME -v ON_ERROR_STOP=1 -f "$root/src/Database/Schema.sql"
+    PGPASSWORD=$DB_PASSWORD PGOPTIONS="-c client_min_messages=warning" psql -q -h 127.0.0.1 -U $DB_USER -d $DB_NAME -v ON_ERROR_STOP=1 -f "$root/src/Database/Schema.sql"
 }
 
 start() {
