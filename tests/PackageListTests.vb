@@ -1,10 +1,9 @@
 '******* JOBS 5 TO 9: ADD, EDIT, DELETE, CLEAR AND SAVE THE ADMISSION'S PACKAGE LIST
 Public Class PackageListTests
     '******* THE PAGE OPENED FOR A NEW PATIENT, THE ADMISSION'S PACKAGE TP1 PREFILLED
-    Private Shared Function OpenPatient(ByRef ptNo As String) As Site
+    Private Shared Function OpenPatient(Optional ByVal ptNo As String = Nothing) As Site
         Dim site As New Site
-        If ptNo Is Nothing Then ptNo = NewPatient()
-        site.Open("?Pt_No=" & ptNo)
+        site.Open("?Pt_No=" & If(ptNo, NewPatient()))
         Return site
     End Function
 
@@ -21,7 +20,7 @@ Public Class PackageListTests
 
     <Fact>
     Public Sub AddListsThePackageWithItsEndDateAndClearsTheEntry()
-        Dim site As Site = OpenPatient(Nothing)
+        Dim site As Site = OpenPatient()
         site.Fields("txtDuration") = "3"
         site.Fields("txtEndDate") = "05/12/2026"
         site.PostBack("btAddPack")
@@ -37,7 +36,7 @@ Public Class PackageListTests
     <InlineData("txtDuration", "", "Enter package duration.")>
     <InlineData("txtStdate", "30/11/2026", "Package start date cannot be less than admission date.")>
     Public Sub AddRefusesAnIncompleteEntry(ByVal field As String, ByVal value As String, ByVal message As String)
-        Dim site As Site = OpenPatient(Nothing)
+        Dim site As Site = OpenPatient()
         site.Fields(field) = value
         site.PostBack("btAddPack")
         Assert.Equal({message}, site.Messages)
@@ -46,7 +45,7 @@ Public Class PackageListTests
 
     <Fact>
     Public Sub AddRefusesAPackageTwice()
-        Dim site As Site = OpenPatient(Nothing)
+        Dim site As Site = OpenPatient()
         site.PostBack("btAddPack")
         Enter(site, "TP1", "24000", "25000", "")
         site.PostBack("btAddPack")
@@ -56,7 +55,7 @@ Public Class PackageListTests
 
     <Fact>
     Public Sub ModeNDiscountsTheSecondAndThirdPackages()
-        Dim site As Site = OpenPatient(Nothing)
+        Dim site As Site = OpenPatient()
         site.PostBack("btAddPack")
         Enter(site, "TP2", "3800", "4000", "10")
         site.PostBack("btAddPack")
@@ -100,7 +99,7 @@ Public Class PackageListTests
 
     <Fact>
     Public Sub ClearEmptiesTheEntryThenTheScreen()
-        Dim site As Site = OpenPatient(Nothing)
+        Dim site As Site = OpenPatient()
         site.PostBack("btAddPack")
         Enter(site, "TP2", "3800", "4000", "10")
         site.PostBack("btClearPack")
