@@ -647,6 +647,7 @@ Partial Class IP_PackageSelection
 
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Warning','Failed to Save');$('#btSave').removeAttr('disabled')", True)
         End Try
 
 
@@ -664,13 +665,14 @@ Partial Class IP_PackageSelection
                 If hidPackageMode.Value = "N" Then
                     If Count >= 2 And i = 1 And Val(hidSecPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(rowCount("DiscountPer")) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
+                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(hidSecPackDiscount.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = hidSecPackDiscount.Value
                     ElseIf Count >= 3 And i = 2 And Val(hidThdPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(rowCount("DiscountPer")) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
+                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(hidThdPackDiscount.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = hidThdPackDiscount.Value
                     Else
+                        If Val(rowCount("DiscountPer")) > 0 Then rowCount("Amount") = rowCount("Actualamount")
                         rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)
                         rowCount("DiscountPer") = 0
                     End If

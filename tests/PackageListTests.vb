@@ -65,6 +65,9 @@ Public Class PackageListTests
         Assert.Equal({"24000.00", "3600.00", "1275.00"}, site.Rows("hidAmount"))
         Assert.Equal({"0", "10.00", "15.00"}, site.Rows("hidDiscountPer"))
         Assert.Matches("<tr class=""pkrow"">\s*<td>1</td>[\s\S]*<td>2</td>[\s\S]*<td>3</td>", site.Html)
+        site.PostBack("rptPackage$ctl00$lnkDelete")
+        Assert.Equal({"4000.00", "1350.00"}, site.Rows("hidAmount"))
+        Assert.Equal({"0", "10.00"}, site.Rows("hidDiscountPer"))
     End Sub
 
     <Fact>
