@@ -80,7 +80,7 @@ Partial Class IP_PackageSelection
             Dim IpdischargeBO As New Cylaza.Mediware.CAS.Domain.IpDischargeBillBLL
             Dim billBLL As New Cylaza.Mediware.CAS.Domain.BillingBLL
             Dim PatientId As String = txtPatientID.Value
-            Dim dtBalamt As New DataTable
+            Dim dtAdmission As New DataTable
             Dim CheckPatient As String
             Dim CheckTransfer As String
             If CheckBlockPatient(PatientId) = False Then
@@ -93,57 +93,57 @@ Partial Class IP_PackageSelection
 
             hidIpno.Value = IpdischargeBO.FindInPatientNo(PatientId, Session("HoCode").ToString)
             txtIpno.Value = hidIpno.Value
-            dtBalamt = IpdischargeBO.GET_IPADMISDATA(hidIpno.Value, Session("HoCode").ToString)
-            If dtBalamt.Rows.Count > 0 Then
-                If IsDBNull(dtBalamt.Rows(0)("DMC_SLNO")) Then
-                    txtSalutation.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Salutn").ToString), "", dtBalamt.Rows(0)("Salutn").ToString)
+            dtAdmission = IpdischargeBO.GET_IPADMISDATA(hidIpno.Value, Session("HoCode").ToString)
+            If dtAdmission.Rows.Count > 0 Then
+                If IsDBNull(dtAdmission.Rows(0)("DMC_SLNO")) Then
+                    txtSalutation.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Salutn").ToString), "", dtAdmission.Rows(0)("Salutn").ToString)
 
-                    txtName.Value = StrConv(dtBalamt.Rows(0)("Ptc_Ptname").ToString, VbStrConv.ProperCase)
+                    txtName.Value = StrConv(dtAdmission.Rows(0)("Ptc_Ptname").ToString, VbStrConv.ProperCase)
 
-                    txtAddress1.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Ptc_Loadd1").ToString), "", dtBalamt.Rows(0)("Ptc_Loadd1").ToString)
+                    txtAddress1.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Ptc_Loadd1").ToString), "", dtAdmission.Rows(0)("Ptc_Loadd1").ToString)
 
-                    txtAddress2.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Ptc_Loadd2").ToString), "", dtBalamt.Rows(0)("Ptc_Loadd2").ToString)
+                    txtAddress2.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Ptc_Loadd2").ToString), "", dtAdmission.Rows(0)("Ptc_Loadd2").ToString)
 
-                    txtAddress3.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Ptc_Loadd3").ToString), "", dtBalamt.Rows(0)("Ptc_Loadd3").ToString)
+                    txtAddress3.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Ptc_Loadd3").ToString), "", dtAdmission.Rows(0)("Ptc_Loadd3").ToString)
 
-                    txtAddress4.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Ptc_Loadd4").ToString), "", dtBalamt.Rows(0)("Ptc_Loadd4").ToString)
+                    txtAddress4.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Ptc_Loadd4").ToString), "", dtAdmission.Rows(0)("Ptc_Loadd4").ToString)
 
-                    txtAge.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Age").ToString), "", dtBalamt.Rows(0)("Age").ToString)
+                    txtAge.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Age").ToString), "", dtAdmission.Rows(0)("Age").ToString)
 
-                    txtBed.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Bedno").ToString), "", dtBalamt.Rows(0)("Bedno").ToString)
+                    txtBed.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Bedno").ToString), "", dtAdmission.Rows(0)("Bedno").ToString)
 
-                    txtDocAdmitted.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Docname").ToString), "", dtBalamt.Rows(0)("Docname").ToString)
+                    txtDocAdmitted.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Docname").ToString), "", dtAdmission.Rows(0)("Docname").ToString)
 
-                    txtRoomCategory.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Rmcatg").ToString), "", dtBalamt.Rows(0)("Rmcatg").ToString)
+                    txtRoomCategory.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Rmcatg").ToString), "", dtAdmission.Rows(0)("Rmcatg").ToString)
 
-                    hidRccode.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Rc_Code").ToString), "", dtBalamt.Rows(0)("Rc_Code").ToString)
+                    hidRccode.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Rc_Code").ToString), "", dtAdmission.Rows(0)("Rc_Code").ToString)
 
-                    hidRtcode.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Rt_Code").ToString), "", dtBalamt.Rows(0)("Rt_Code").ToString)
+                    hidRtcode.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Rt_Code").ToString), "", dtAdmission.Rows(0)("Rt_Code").ToString)
 
-                    If dtBalamt.Rows(0)("Ipd_Date").ToString = "" Then
+                    If dtAdmission.Rows(0)("Ipd_Date").ToString = "" Then
                         txtAdmissionDate.Value = ""
                     Else
-                        txtAdmissionDate.Value = _genFun.GetDateString(dtBalamt.Rows(0)("Ipd_Date"), "dd/MM/yyyy")
+                        txtAdmissionDate.Value = _genFun.GetDateString(dtAdmission.Rows(0)("Ipd_Date"), "dd/MM/yyyy")
                     End If
 
-                    If dtBalamt.Rows(0)("Ipd_Disc").ToString = "" Then
+                    If dtAdmission.Rows(0)("Ipd_Disc").ToString = "" Then
                         hidDisdate.Value = ""
                     Else
-                        hidDisdate.Value = _genFun.GetDateString(dtBalamt.Rows(0)("Ipd_Disc"), "dd/MM/yyyy")
+                        hidDisdate.Value = _genFun.GetDateString(dtAdmission.Rows(0)("Ipd_Disc"), "dd/MM/yyyy")
                     End If
-                    hidSccode.Value = IIf(IsDBNull(dtBalamt.Rows(0)("Sc_Code")), "", dtBalamt.Rows(0)("Sc_Code"))
+                    hidSccode.Value = IIf(IsDBNull(dtAdmission.Rows(0)("Sc_Code")), "", dtAdmission.Rows(0)("Sc_Code"))
                     Dim ObjIpBill As New Cylaza.Mediware.CAS.Domain.IpDischargeBillBLL
                     Dim objIPBLL As New Cylaza.Mediware.CAS.Domain.IPAdmissionBLL
 
                     '************ GET PACKAGE DETAILS ********
                     Dim dtPackage As New DataTable
 
-                    dtPackage = ObjIpBill.GetPatientPackageDetails(hidIpno.Value, "", dtBalamt.Rows(0)("Pk_Code").ToString, "")
+                    dtPackage = ObjIpBill.GetPatientPackageDetails(hidIpno.Value, "", dtAdmission.Rows(0)("Pk_Code").ToString, "")
 
                     '********* GET OP PACKAGE DETAILS FROM QPK_PACKAGE0P FOR COPYING TO PAKAGE MASTER
-                    If dtPackage.Rows.Count = 0 And dtBalamt.Rows(0)("Pk_Code").ToString <> "" Then
+                    If dtPackage.Rows.Count = 0 And dtAdmission.Rows(0)("Pk_Code").ToString <> "" Then
                         dtPackage.Clear()
-                        dtPackage = objIPBLL.GetDatatableForPackage("", dtBalamt.Rows(0)("Pk_Code").ToString, "", hidRtcode.Value, "")
+                        dtPackage = objIPBLL.GetDatatableForPackage("", dtAdmission.Rows(0)("Pk_Code").ToString, "", hidRtcode.Value, "")
                         txtPackName.Value = IIf(IsDBNull(dtPackage.Rows(0)("Pkc_Desc").ToString), "", dtPackage.Rows(0)("Pkc_Desc").ToString)
                         hidPkcode.Value = IIf(IsDBNull(dtPackage.Rows(0)("Pk_Code").ToString), "", dtPackage.Rows(0)("Pk_Code").ToString)
                         txtAmount.Value = IIf(IsDBNull(dtPackage.Rows(0)("Amount").ToString), 0, Val(dtPackage.Rows(0)("Amount").ToString))
@@ -154,8 +154,8 @@ Partial Class IP_PackageSelection
 
                     '************ GET PACKAGE START DATE DETAILS ********
                     If hidPkcode.Value.Trim <> "" Then
-                        txtStdate.Value = _genFun.GetDateString(dtBalamt.Rows(0)("Ipd_Date"), "dd/MM/yyyy")
-                        txtEndDate.Value = _genFun.GetDateString(dtBalamt.Rows(0)("ipd_disc"), "dd/MM/yyyy")
+                        txtStdate.Value = _genFun.GetDateString(dtAdmission.Rows(0)("Ipd_Date"), "dd/MM/yyyy")
+                        txtEndDate.Value = _genFun.GetDateString(dtAdmission.Rows(0)("ipd_disc"), "dd/MM/yyyy")
                         Dim Stdate As Date
                         Dim Enddate As Date
                         _genFun.ConvertToDate(txtStdate.Value, Stdate, "dd/MM/yyyy")
@@ -343,16 +343,16 @@ Partial Class IP_PackageSelection
                 Exit Sub
             End If
 
-            Dim StrDate As Date
+            Dim Stdate As Date
             Dim EndDate As Date
             '********** GET END DATE WITH STDATE AND DURATION ******
-            _genFun.ConvertToDate(txtStdate.Value, StrDate, "dd/MM/yyyy")
+            _genFun.ConvertToDate(txtStdate.Value, Stdate, "dd/MM/yyyy")
             Dim duration As Integer = Val(txtDuration.Value)
-            EndDate = StrDate.AddDays(duration - 1)
+            EndDate = Stdate.AddDays(duration - 1)
             txtEndDate.Value = _genFun.GetDateString(EndDate, "dd/MM/yyyy")
             '******* CONVERT END DATE
             _genFun.ConvertToDate(txtEndDate.Value, EndDate, "dd/MM/yyyy")
-            If StrDate.Date < admissionDate.Date Then
+            If Stdate.Date < admissionDate.Date Then
                 setalert("Package start date cannot be less than admission date.")
                 txtStdate.Focus()
                 Exit Sub
@@ -607,34 +607,34 @@ Partial Class IP_PackageSelection
 #Region "SAVE CLICK METHOD"
     Protected Sub btSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btSave.Click
         Try
-            Dim objIpDischargBll As New Cylaza.Mediware.CAS.Domain.IpDischargeBillBLL
+            Dim objIpDischargeBll As New Cylaza.Mediware.CAS.Domain.IpDischargeBillBLL
 
-            Dim objeDto As Cylaza.Mediware.CAS.Core.PatientPackageDto
+            Dim objPackageDto As Cylaza.Mediware.CAS.Core.PatientPackageDto
 
             Dim packCodeList As New List(Of Cylaza.Mediware.CAS.Core.PatientPackageDto)
 
-            Dim odate As Date
+            Dim Enddate As Date
             Dim Stdate As Date
             If rptPackage.Items.Count > 0 Then
                 For slno As Integer = 0 To rptPackage.Items.Count - 1
                     Dim row = rptPackage.Items(slno)
-                    objeDto = New Cylaza.Mediware.CAS.Core.PatientPackageDto
-                    objeDto.Pkcode = CType(row.FindControl("hidPkcode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                    objeDto.Ptno = txtPatientID.Value
-                    objeDto.Ipno = hidIpno.Value
+                    objPackageDto = New Cylaza.Mediware.CAS.Core.PatientPackageDto
+                    objPackageDto.Pkcode = CType(row.FindControl("hidPkcode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
+                    objPackageDto.Ptno = txtPatientID.Value
+                    objPackageDto.Ipno = hidIpno.Value
                     _genFun.ConvertToDate(CType(row.FindControl("hidStdate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value, Stdate, "dd/MM/yyyy")
-                    objeDto.StartDate = Stdate
-                    objeDto.Duration = CType(row.FindControl("hidDuration"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                    _genFun.ConvertToDate(CType(row.FindControl("hidEnddate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value, odate, "dd/MM/yyyy")
-                    objeDto.EndDate = odate
-                    objeDto.PknAmount = Val(CType(row.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value)
-                    objeDto.ActPknAmount = Val(CType(row.FindControl("hidActualAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value)
-                    objeDto.DiscountPer = Val(CType(row.FindControl("hidDiscountPer"), System.Web.UI.HtmlControls.HtmlInputHidden).Value)
-                    packCodeList.Add(objeDto)
+                    objPackageDto.StartDate = Stdate
+                    objPackageDto.Duration = CType(row.FindControl("hidDuration"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
+                    _genFun.ConvertToDate(CType(row.FindControl("hidEnddate"), System.Web.UI.HtmlControls.HtmlInputHidden).Value, Enddate, "dd/MM/yyyy")
+                    objPackageDto.EndDate = Enddate
+                    objPackageDto.PknAmount = Val(CType(row.FindControl("hidAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value)
+                    objPackageDto.ActPknAmount = Val(CType(row.FindControl("hidActualAmount"), System.Web.UI.HtmlControls.HtmlInputHidden).Value)
+                    objPackageDto.DiscountPer = Val(CType(row.FindControl("hidDiscountPer"), System.Web.UI.HtmlControls.HtmlInputHidden).Value)
+                    packCodeList.Add(objPackageDto)
                 Next
             End If
 
-            Dim saveSts As String = objIpDischargBll.SavePatientPackageDetails(packCodeList, hidIpno.Value)
+            Dim saveSts As String = objIpDischargeBll.SavePatientPackageDetails(packCodeList, hidIpno.Value)
             If saveSts = "True" Then
 
                 Dim msg As String = "Data saved successfully."
@@ -656,33 +656,33 @@ Partial Class IP_PackageSelection
 #End Region
     Public Sub RecalculationPackageAmount(ByRef objTable As DataTable)
         Try
-            Dim rowCount As DataRow
+            Dim pkgRow As DataRow
             Dim slno As Integer = 1
             Dim Count As Integer = objTable.Rows.Count
             For i As Integer = 0 To objTable.Rows.Count - 1
-                rowCount = objTable.Rows(i)
-                rowCount("Slno") = slno
+                pkgRow = objTable.Rows(i)
+                pkgRow("Slno") = slno
                 If hidPackageMode.Value = "N" Then
                     If Count >= 2 And i = 1 And Val(hidSecPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(hidSecPackDiscount.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
-                        rowCount("DiscountPer") = hidSecPackDiscount.Value
+                        pkgRow("Amount") = FormatNumber(Val(pkgRow("Actualamount")) - (Val(pkgRow("Actualamount")) * (Val(hidSecPackDiscount.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
+                        pkgRow("DiscountPer") = hidSecPackDiscount.Value
                     ElseIf Count >= 3 And i = 2 And Val(hidThdPackDiscount.Value) > 0 Then
 
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Actualamount")) - (Val(rowCount("Actualamount")) * (Val(hidThdPackDiscount.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
-                        rowCount("DiscountPer") = hidThdPackDiscount.Value
+                        pkgRow("Amount") = FormatNumber(Val(pkgRow("Actualamount")) - (Val(pkgRow("Actualamount")) * (Val(hidThdPackDiscount.Value) / 100)), hidDecimal.Value, GroupDigits:=TriState.False)
+                        pkgRow("DiscountPer") = hidThdPackDiscount.Value
                     Else
-                        If Val(rowCount("DiscountPer")) > 0 Then rowCount("Amount") = rowCount("Actualamount")
-                        rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)
-                        rowCount("DiscountPer") = 0
+                        If Val(pkgRow("DiscountPer")) > 0 Then pkgRow("Amount") = pkgRow("Actualamount")
+                        pkgRow("Amount") = FormatNumber(Val(pkgRow("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)
+                        pkgRow("DiscountPer") = 0
                     End If
                 Else
-                    rowCount("Amount") = FormatNumber(Val(rowCount("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)
-                    rowCount("DiscountPer") = 0
+                    pkgRow("Amount") = FormatNumber(Val(pkgRow("Amount")), hidDecimal.Value, GroupDigits:=TriState.False)
+                    pkgRow("DiscountPer") = 0
                 End If
 
                 slno = slno + 1
-                rowCount.AcceptChanges()
+                pkgRow.AcceptChanges()
             Next
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
