@@ -7,7 +7,6 @@ Imports System.Web
 
 Partial Class IP_PackageSelection
     Inherits System.Web.UI.Page
-    Private _ipAdmissionBll As New Cylaza.Mediware.CAS.Domain.IPAdmissionBLL
     Dim _genFun As New GenFunction
     Dim decCount As Integer
     Private _ApproximateBLL As New Cylaza.Mediware.CAS.Domain.ApproximateBLL
@@ -15,12 +14,11 @@ Partial Class IP_PackageSelection
         Try
             If IsPostBack = False Then
                 txtPatientID.Focus()
-                Dim objHospital As New HospitalDto
                 Dim objHospitalDto As New HospitalDto
                 Dim objhospitalBLL As New Cylaza.Mediware.CAS.Domain.HospitalBLL
                 Dim objcriteria As New Criteria
                 objHospitalDto = objhospitalBLL.Retrieve(objcriteria)(0)
-                decCount = Convert.ToInt32(Convert.ToDecimal(objHospitalDto.HospitalDecimal))
+                decCount = Convert.ToInt32(objHospitalDto.HospitalDecimal)
                 hidDecimal.Value = decCount
                 Dim dtParam As New DataTable
                 dtParam = _ApproximateBLL.GetIPParamDetails(Session("HoCode").ToString)
@@ -82,12 +80,10 @@ Partial Class IP_PackageSelection
             Dim PatientId As String = txtPatientID.Value
             Dim dtAdmission As New DataTable
             Dim CheckPatient As String
-            Dim CheckTransfer As String
             If CheckBlockPatient(PatientId) = False Then
                 Exit Sub
             End If
             CheckPatient = billBLL.CheckPatientAdmittedStatus(PatientId)
-            CheckTransfer = ""
             If (CheckPatient <> "N") Then
             End If
 
@@ -204,7 +200,6 @@ Partial Class IP_PackageSelection
         Dim objlinkBLL As New Cylaza.Mediware.CAS.Domain.MRDPatientLinkingBLL
         Dim dtPatientMsg As New DataTable
         Dim strPatientMessage As String = ""
-        Dim _genFun As New GenFunction
         Try
             dtPatientMsg = objlinkBLL.CheckPatientMessage(PatientNo)
             If dtPatientMsg.Rows.Count > 0 Then
@@ -223,7 +218,6 @@ Partial Class IP_PackageSelection
             End If
 
         Catch ex As Exception
-            Dim _genFunction As New GenFunction
             _genFun.AddToLogFile("Method : " & Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             Return False
         End Try
@@ -482,7 +476,7 @@ Partial Class IP_PackageSelection
             txtDiscountPer.Value = ""
 
         Catch ex As Exception
-            Dim msg As String = ex.Message.ToString
+            Dim msg As String = ex.Message
 
             If InStr(UCase(msg), "Column 'Pk_Code' is constrained to be unique", CompareMethod.Text) > 0 Then
                 If InStr(UCase(msg), "Pk_Code", CompareMethod.Text) > 0 Then
@@ -497,7 +491,6 @@ Partial Class IP_PackageSelection
 #End Region
     Protected Sub rptPackage_ItemCommand(ByVal source As Object, ByVal e As RepeaterCommandEventArgs) Handles rptPackage.ItemCommand
         Try
-            Dim Srlno As Integer = 0
             Select Case e.CommandName
                 Case "Edit"
                     For i As Integer = 0 To rptPackage.Items.Count - 1
@@ -637,8 +630,7 @@ Partial Class IP_PackageSelection
             Dim saveSts As String = objIpDischargeBll.SavePatientPackageDetails(packCodeList, hidIpno.Value)
             If saveSts = "True" Then
 
-                Dim msg As String = "Data saved successfully."
-                _genFun.RunScript(Me, "ShowError('Info','" + msg + "');$('#btSave').removeAttr('disabled')", True)
+                _genFun.RunScript(Me, "ShowError('Info','Data saved successfully.');$('#btSave').removeAttr('disabled')", True)
                 BindPackage()
             Else
                 _genFun.RunScript(Me, "ShowError('Warning','Failed to Save');$('#btSave').removeAttr('disabled')", True)
@@ -693,8 +685,6 @@ Partial Class IP_PackageSelection
         Try
             Dim objmenu As New Cylaza.Mediware.CAS.Domain.MenuBLL
             Dim dtRights As New DataTable
-            Dim strUR As New System.Text.StringBuilder
-            Dim Strip As String = ""
             dtRights = objmenu.GetUserMenuData(Session("HoCode"), Session("UserCode"), _
                                                       Session("UserName"), "IP", "S", "")
             hidEditright.Value = "N"
