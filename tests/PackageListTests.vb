@@ -1,4 +1,4 @@
-'******* JOBS 5 TO 9: ADD, EDIT, DELETE, CLEAR AND SAVE THE ADMISSION'S PACKAGE LIST
+'******* ADD, EDIT, DELETE, CLEAR AND SAVE THE ADMISSION'S PACKAGE LIST
 Public Class PackageListTests
     '******* THE PAGE OPENED FOR A NEW PATIENT, THE ADMISSION'S PACKAGE TP1 PREFILLED
     Private Shared Function OpenPatient(Optional ByVal ptNo As String = Nothing) As Site

@@ -1,4 +1,4 @@
-'******* JOBS 3, 4 AND 10: WHAT THE PAGE'S SCRIPTS ASK OF THE SERVER
+'******* WHAT THE PAGE'S SCRIPTS ASK OF THE SERVER
 Public Class ScriptTests
     <Fact>
     Public Sub GetEndDateCountsTheStartDayIn()

@@ -1,4 +1,4 @@
-'******* JOBS 1 AND 2: OPENING THE PAGE AND SEARCHING AN IN-PATIENT
+'******* OPENING THE PAGE AND SEARCHING AN IN-PATIENT
 Public Class SearchTests
     <Fact>
     Public Sub OpeningReadsTheHospitalSettings()
